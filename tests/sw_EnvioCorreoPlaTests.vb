@@ -31,24 +31,22 @@ Public Class sw_EnvioCorreoPlaTests
         Assert.Contains("Hola Luis, su folio es R1002.", servicios.Correo("Prueba"))
     End Sub
 
-    Private Function Espera(Of T As ComponentModel.AsyncCompletedEventArgs)(inicia As Action(Of Action(Of T))) As T
-        Dim recibido As T = Nothing
+    ' Runs inicia and waits for the EnviaCorreoCompleted event that it brings about.
+    Private Function EsperaEnviaCorreo(inicia As Action) As sw_EnvioCorreoPla.EnviaCorreoCompletedEventArgs
+        Dim recibido As sw_EnvioCorreoPla.EnviaCorreoCompletedEventArgs = Nothing
         Dim listo As New ManualResetEventSlim()
-        inicia(Sub(e)
-                   recibido = e
-                   listo.Set()
-               End Sub)
+        AddHandler cliente.EnviaCorreoCompleted, Sub(s, e)
+                                                     recibido = e
+                                                     listo.Set()
+                                                 End Sub
+        inicia()
         Assert.True(listo.Wait(30000))
         Return recibido
     End Function
 
     <Fact>
     Public Sub EnviaCorreoAsyncEntregaLaRespuestaEnElEvento()
-        Dim e = Espera(Of sw_EnvioCorreoPla.EnviaCorreoCompletedEventArgs)(
-            Sub(fin)
-                AddHandler cliente.EnviaCorreoCompleted, Sub(s, a) fin(a)
-                cliente.EnviaCorreoAsync(servicios.Plantilla, "ana@example.com", "", "encuestas@example.com", "Asincrono", "{nombre}", "Ana", "envio")
-            End Sub)
+        Dim e = EsperaEnviaCorreo(Sub() cliente.EnviaCorreoAsync(servicios.Plantilla, "ana@example.com", "", "encuestas@example.com", "Asincrono", "{nombre}", "Ana", "envio"))
         Assert.Equal("envio", e.UserState)
         Assert.Contains("ana@example.com", e.Result)
         Assert.Contains("Hola Ana", servicios.Correo("Asincrono"))
@@ -56,12 +54,10 @@ Public Class sw_EnvioCorreoPlaTests
 
     <Fact>
     Public Sub CancelAsyncReportaLaLlamadaCancelada()
-        Dim e = Espera(Of sw_EnvioCorreoPla.EnviaCorreoCompletedEventArgs)(
-            Sub(fin)
-                AddHandler cliente.EnviaCorreoCompleted, Sub(s, a) fin(a)
-                cliente.EnviaCorreoAsync(servicios.Plantilla, "ana@example.com", "", "encuestas@example.com", "Cancelado", "", "", "cancelar")
-                cliente.CancelAsync("cancelar")
-            End Sub)
+        Dim e = EsperaEnviaCorreo(Sub()
+                                      cliente.EnviaCorreoAsync(servicios.Plantilla, "ana@example.com", "", "encuestas@example.com", "Cancelado", "", "", "cancelar")
+                                      cliente.CancelAsync("cancelar")
+                                  End Sub)
         Assert.True(e.Cancelled)
         Assert.Throws(Of InvalidOperationException)(Function() e.Result)
     End Sub
@@ -70,11 +66,7 @@ Public Class sw_EnvioCorreoPlaTests
     Public Sub UnaPlantillaQueNoSeLeeEsUnFallo()
         Dim noHay = Path.Combine(servicios.Raiz, "no-existe.html")
         Assert.ThrowsAny(Of SoapException)(Function() cliente.EnviaCorreo(noHay, "ana@example.com", "", "encuestas@example.com", "Fallo", "", ""))
-        Dim e = Espera(Of sw_EnvioCorreoPla.EnviaCorreoCompletedEventArgs)(
-            Sub(fin)
-                AddHandler cliente.EnviaCorreoCompleted, Sub(s, a) fin(a)
-                cliente.EnviaCorreoAsync(noHay, "ana@example.com", "", "encuestas@example.com", "Fallo", "", "")
-            End Sub)
+        Dim e = EsperaEnviaCorreo(Sub() cliente.EnviaCorreoAsync(noHay, "ana@example.com", "", "encuestas@example.com", "Fallo", "", ""))
         Assert.NotNull(e.Error)
         Assert.ThrowsAny(Of Exception)(Function() e.Result)
     End Sub
