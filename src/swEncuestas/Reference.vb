@@ -164,6 +164,10 @@ Namespace swEncuestas
         End Function
     End Class
     
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.4084.0")>  _
+    Public Delegate Sub F_XTS088SP_RecuperaReservacionCompletedEventHandler(ByVal sender As Object, ByVal e As F_XTS088SP_RecuperaReservacionCompletedEventArgs)
+    
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.4084.0"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -186,6 +190,10 @@ Namespace swEncuestas
             End Get
         End Property
     End Class
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.4084.0")>  _
+    Public Delegate Sub F_XTS089SP_RecuperaCodigoPromocionCompletedEventHandler(ByVal sender As Object, ByVal e As F_XTS089SP_RecuperaCodigoPromocionCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.4084.0"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
